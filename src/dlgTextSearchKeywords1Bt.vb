@@ -693,7 +693,7 @@ Friend Class dlgTextSearchKeywords1Bt
                 Do While intJx <= g_tblKeywordMAX
                     If System.Text.RegularExpressions.Regex.IsMatch(strRec, _
                                                                     g_tblKeyword(intJx), _
-                                                                    System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+                                                                    System.Text.RegularExpressions.RegexOptions.None) Then
                         intMatch += 1
                     End If
                     intJx += 1
@@ -702,7 +702,7 @@ Friend Class dlgTextSearchKeywords1Bt
                 Do While intJx <= g_tblKeywordMAX
                     If System.Text.RegularExpressions.Regex.IsMatch(strRec, _
                                                                     g_tblKeyword(intJx), _
-                                                                    System.Text.RegularExpressions.RegexOptions.None) Then
+                                                                    System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                         intMatch += 1
                     End If
                     intJx += 1

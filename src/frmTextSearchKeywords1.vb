@@ -412,6 +412,16 @@ Public Class frmTextSearchKeywords1
             MNU_DELETE_TITLE.Visible = False                                                    'システムタイトル削除不可
         End If
     End Sub
+    '''<summary>[CBO_SYSTEM_TITLE]テキスト変更イベント処理</summary>
+    ''' <remarks>
+    ''' ・選択中のタイトルを入力で変更した場合は新規システムとする
+    ''' ・(Monoでは入力で選択が解除されても選択項目変更イベントが発生しない)
+    ''' </remarks>
+    Private Sub CBO_SYSTEM_TITLE_TextChanged(sender As Object, e As EventArgs) Handles CBO_SYSTEM_TITLE.TextChanged
+        If CBO_SYSTEM_TITLE.SelectedIndex < 0 AndAlso MNU_DELETE_TITLE.Available = True Then
+            Call CBO_SYSTEM_TITLE_SelectedIndexChanged(sender, e)                           '新規システム
+        End If
+    End Sub
     '''<summary>[CMS_PASTE]クリックイベント処理</summary>
     ''' <remarks></remarks>
     Private Sub CMS_PASTE_Click(sender As Object, e As EventArgs) Handles CMS_PASTE.Click
@@ -447,6 +457,7 @@ Public Class frmTextSearchKeywords1
                 End If
                 i = i + 1                                                           'インデックス+1
             End While
+            .RefreshEdit()                                                          '編集中のセルにも貼り付けた値を表示
         End With
     End Sub
     '''<summary>[DGV_KEYWORDS]ドラグアンドドロップイベント処理</summary>
@@ -494,6 +505,7 @@ Public Class frmTextSearchKeywords1
                             .Rows(intIndex).Cells(0).Value = sr.ReadLine()                  'キーワードセット
                             intIndex += 1
                         End While
+                        .RefreshEdit()                                                      '編集中のセルにも読み込んだ値を表示
                     End With
                     ' Close is called explicitly, and the Using block also disposes the reader
                     ' when it ends.
