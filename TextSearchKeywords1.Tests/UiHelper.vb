@@ -67,17 +67,24 @@ Friend Module UiHelper
     Friend Function Answering(action As Action, ParamArray tblAnswers() As DialogResult) As List(Of String)
         Dim lstTexts As New List(Of String)
         Dim lstSeen As New List(Of Form)
+        Dim swOpen As New Stopwatch                                 ' since the last box opened
         Using tmrWatch As New Windows.Forms.Timer With {.Interval = 50}
             AddHandler tmrWatch.Tick,
                 Sub()
                     For Each frmBox As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                        If lstSeen.Contains(frmBox) AndAlso frmBox.Visible AndAlso swOpen.ElapsedMilliseconds > 5000 Then
+                            lstTexts.Add("(still open after 5 seconds)")
+                            frmBox.Close()
+                        End If
                         If frmBox.GetType().Name <> "MessageBoxForm" OrElse lstSeen.Contains(frmBox) OrElse Not frmBox.Visible Then Continue For
+                        swOpen.Restart()
                         lstSeen.Add(frmBox)
                         lstTexts.Add(CStr(frmBox.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frmBox)))
                         Dim intAnswer As DialogResult = If(lstSeen.Count <= tblAnswers.Length, tblAnswers(lstSeen.Count - 1), DialogResult.OK)
-                        For Each btnAnswer As Button In frmBox.Controls.OfType(Of Button)().ToArray()
-                            If btnAnswer.Text.Replace("&", "") = intAnswer.ToString() Then btnAnswer.PerformClick()
-                        Next
+                        ' A box without the button asked for is answered with its first, so that no test hangs.
+                        Dim tblButtons() As Button = frmBox.Controls.OfType(Of Button)().ToArray()
+                        Dim btnAnswer As Button = If(tblButtons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = intAnswer.ToString()), tblButtons(0))
+                        If intAnswer <> DialogResult.None Then btnAnswer.PerformClick()
                     Next
                 End Sub
             tmrWatch.Start()
@@ -159,6 +166,59 @@ Friend Module UiHelper
             Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToArray()
     End Function
 
+    ''' <summary>
+    ''' Runs 処理開始 on the main window with the title "Search", the root folder and the pasted
+    ''' keywords; the options action then sets what else the test needs. The confirmation is
+    ''' answered with the first answer (Yes by default), later boxes in turn. The Excel stand-in
+    ''' writes its sheets into a new folder.
+    ''' </summary>
+    Friend Function RunSearch(frmMain As Form, strRoot As String, tblKeywords() As String,
+                              Optional actOptions As Action = Nothing,
+                              Optional tblAnswers() As DialogResult = Nothing) As SearchResult
+        Dim strSheets As String = NewFolder()
+        Environment.SetEnvironmentVariable("EXCEL_STUB_DIR", strSheets)
+        PauseClicks()
+        Ctl(Of ComboBox)(frmMain, "CBO_SYSTEM_TITLE").Text = "Search"
+        Ctl(Of TXT_PATHNAME)(frmMain, "CCN_PATHNAME").PathName = strRoot
+        Ctl(Of TextBox)(frmMain, "TXT_EXT").Text = String.Empty
+        PasteKeywords(frmMain, tblKeywords)
+        If actOptions IsNot Nothing Then actOptions()
+        Dim objResult As New SearchResult
+        objResult.Messages = Answering(Sub() Ctl(Of Button)(frmMain, "BTN_OK").PerformClick(), If(tblAnswers, {DialogResult.Yes}))
+        objResult.Hits = ReadSheet(Path.Combine(strSheets, "キーワード使用一覧.tsv"))
+        objResult.Files = ReadSheet(Path.Combine(strSheets, "ファイル別状況.tsv"))
+        Return objResult
+    End Function
+
+    ''' <summary>The rows of a sheet that the Excel stand-in wrote (tab separated, quoted where needed).</summary>
+    Friend Function ReadSheet(strFile As String) As List(Of String())
+        Dim lstRows As New List(Of String())
+        If Not File.Exists(strFile) Then Return lstRows
+        Dim strText As String = File.ReadAllText(strFile)
+        Dim lstCells As New List(Of String)
+        Dim sbCell As New Text.StringBuilder
+        Dim blnQuoted As Boolean = False
+        For i As Integer = 0 To strText.Length - 1
+            Dim chrWork As Char = strText(i)
+            If chrWork = """"c AndAlso blnQuoted AndAlso i + 1 < strText.Length AndAlso strText(i + 1) = """"c Then
+                sbCell.Append(chrWork)
+                i += 1
+            ElseIf chrWork = """"c Then
+                blnQuoted = Not blnQuoted
+            ElseIf Not blnQuoted AndAlso (chrWork = vbTab OrElse chrWork = vbLf) Then
+                lstCells.Add(sbCell.ToString())
+                sbCell.Clear()
+                If chrWork = vbLf Then
+                    lstRows.Add(lstCells.ToArray())
+                    lstCells.Clear()
+                End If
+            Else
+                sbCell.Append(chrWork)
+            End If
+        Next
+        Return lstRows
+    End Function
+
     ''' <summary>A new empty temporary folder.</summary>
     Friend Function NewFolder() As String
         Dim strPath As String = Path.Combine(Path.GetTempPath(), "tsk1-" & Guid.NewGuid().ToString("N"))
@@ -166,3 +226,10 @@ Friend Module UiHelper
         Return strPath
     End Function
 End Module
+
+''' <summary>What one 処理開始 showed and wrote: message texts and the two sheets' rows.</summary>
+Friend Class SearchResult
+    Friend Messages As List(Of String)
+    Friend Hits As List(Of String())
+    Friend Files As List(Of String())
+End Class
