@@ -126,9 +126,9 @@ Friend Module modTextSearchKeywords1
 
         '-------------------------------------------------------
         '   Shift_JISとEUC-JPは2バイト文字として読めるバイト数の多い方
-        '   (同数ならEUC-JP: Shift_JISでは半角カナとしても読めるため)
+        '   (EUC-JPのかな漢字はShift_JISでは半角カナの並びになる。同数ならShift_JIS)
         '-------------------------------------------------------
-        If FP_CountMultiByte(bytData, AddressOf FP_LengthEUC) >= FP_CountMultiByte(bytData, AddressOf FP_LengthSJIS) Then
+        If FP_CountMultiByte(bytData, AddressOf FP_LengthEUC) > FP_CountMultiByte(bytData, AddressOf FP_LengthSJIS) Then
             Return System.Text.Encoding.GetEncoding(51932)              'EUC-JP
         End If
         Return System.Text.Encoding.GetEncoding(932)                    'Shift_JIS
@@ -161,11 +161,7 @@ Friend Module modTextSearchKeywords1
             Case &HF0 To &HF4 : intChar = 4
             Case Else : Return 0
         End Select
-        Dim j As Integer                                                '後続バイトのインデックス
-        For j = i + 1 To Math.Min(i + intChar, bytData.Length) - 1
-            If bytData(j) < &H80 OrElse bytData(j) > &HBF Then Return 0
-        Next
-        Return intChar
+        Return FP_CheckTrailBytes(bytData, i, intChar, &H80, &HBF)
     End Function
     '''<summary>Shift_JISの文字のバイト数(0: 不正)</summary>
     Private Function FP_LengthSJIS(ByVal bytData As Byte(), ByVal i As Integer) As Integer
@@ -186,9 +182,14 @@ Friend Module modTextSearchKeywords1
             Case &H8F : intChar = 3                                     '補助漢字
             Case Else : Return 0
         End Select
+        Return FP_CheckTrailBytes(bytData, i, intChar, &HA1, &HFE)
+    End Function
+    '''<summary>後続バイトが範囲内なら文字のバイト数(範囲外は0)</summary>
+    Private Function FP_CheckTrailBytes(ByVal bytData As Byte(), ByVal i As Integer, ByVal intChar As Integer,
+                                        ByVal bytLow As Byte, ByVal bytHigh As Byte) As Integer
         Dim j As Integer                                                '後続バイトのインデックス
         For j = i + 1 To Math.Min(i + intChar, bytData.Length) - 1
-            If bytData(j) < &HA1 OrElse bytData(j) > &HFE Then Return 0
+            If bytData(j) < bytLow OrElse bytData(j) > bytHigh Then Return 0
         Next
         Return intChar
     End Function
