@@ -7,14 +7,14 @@ Public Class MainFormTests
     Public Sub Start_BringsBackSavedTitleOptionsAndPlace_AndShowsVersion()
         Dim strRoot As String = NewFolder()
         SaveSettings({"System A", strRoot, "TXT,CSV"})
-        With TextSearchKeywords1.My.MySettings.Default
-            .UCase = True
-            .PrevNext = True
-            .NewLine = 2
-            .FormLocation = New Point(60, 50)
-            .Save()
-        End With
         RunUi(Sub()
+                  With TextSearchKeywords1.My.MySettings.Default
+                      .UCase = True
+                      .PrevNext = True
+                      .NewLine = 2
+                      .FormLocation = New Point(60, 50)
+                      .Save()
+                  End With
                   Dim frmMain = ShowMain()
                   Dim cboTitle = Ctl(Of ComboBox)(frmMain, "CBO_SYSTEM_TITLE")
                   Assert.Equal({"System A"}, cboTitle.Items.Cast(Of String)())
