@@ -98,17 +98,11 @@ Public Class Worksheets
         End Get
     End Property
 
-    '''<summary>シートを追加(After 指定時はその後ろ、無ければ先頭)</summary>
-    Public Function Add(Optional ByVal Before As Object = Nothing, Optional ByVal After As Object = Nothing) As Worksheet
+    '''<summary>シートを追加(After 指定時はその後ろ、無ければ末尾)</summary>
+    Public Function Add(Optional ByVal After As Object = Nothing) As Worksheet
         m_intNext += 1
         Dim objSheet As New Worksheet(Me, "Sheet" & m_intNext)
-        If After IsNot Nothing Then
-            Items.Insert(Items.IndexOf(CType(After, Worksheet)) + 1, objSheet)
-        ElseIf Before IsNot Nothing Then
-            Items.Insert(Items.IndexOf(CType(Before, Worksheet)), objSheet)
-        Else
-            Items.Add(objSheet)
-        End If
+        Items.Insert(If(After Is Nothing, Items.Count, Items.IndexOf(CType(After, Worksheet)) + 1), objSheet)
         Return objSheet
     End Function
 End Class
