@@ -24,7 +24,7 @@ Friend NotInheritable Class MessageBox2
     ''' <param name="intButtons">ボタン</param>
     ''' <param name="intIcon">アイコン</param>
     ''' <param name="intDefaultButton">既定のボタン</param>
-    ''' <returns>押されたボタン(自動的に閉じた場合はCancel)</returns>
+    ''' <returns>押されたボタン</returns>
     ''' <remarks>表示前に無かったフォームをタイマーで閉じる</remarks>
     Friend Shared Function DialogShowTm(ByVal objOwner As IWin32Window, ByVal strText As String,
                                         ByVal intSeconds As Integer, ByVal strCaption As String,
