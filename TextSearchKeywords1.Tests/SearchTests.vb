@@ -149,6 +149,10 @@ Public Class SearchTests
                   Assert.Empty(objResult.Files)
                   ' Return value 0: the title is not stored.
                   Assert.Empty(Ctl(Of ComboBox)(frmMain, "CBO_SYSTEM_TITLE").Items)
+                  ' The search has ended: Esc closes the main window again.
+                  PauseClicks()
+                  PressKey(frmMain, Keys.Escape)
+                  Assert.True(frmMain.IsDisposed)
               End Sub)
     End Sub
 End Class

@@ -327,6 +327,7 @@ Friend Class dlgTextSearchKeywords1Bt
 
         'メイン処理呼出し
         GP_BatchMainProc()
+        g_swExcelDuringProc = False                                     '処理終了(Excel出力中フラグ off)
 
         'フォームを閉じる
         Me.Close()
