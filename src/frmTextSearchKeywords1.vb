@@ -169,15 +169,15 @@ Public Class frmTextSearchKeywords1
                 stsMnt.RootPath.Add(g_tblSystem(i).RootPath)
                 stsMnt.Extentions.Add(g_tblSystem(i).Extentions)
             Next
-            '---------------------------------------------------
-            '   その他
-            '---------------------------------------------------
-            stsMnt.UCase = CHK_CASE.Checked                                         '大文字、小文字の区別
-            stsMnt.Regex = CHK_REGEX.Checked                                        '正規表現の使用
-            stsMnt.PrevNext = CHK_PREV_NEXT.Checked                                 '前後の行を検索対象に追加
-            stsMnt.NewLine = CBO_NEWLINE.SelectedIndex                              '改行コードモード
-            stsMnt.CellWordWrap = CHK_WORDWRAP.Checked                              'セルテキストの折り返し
         End If
+        '---------------------------------------------------
+        '   その他
+        '---------------------------------------------------
+        stsMnt.UCase = CHK_CASE.Checked                                             '大文字、小文字の区別
+        stsMnt.Regex = CHK_REGEX.Checked                                            '正規表現の使用
+        stsMnt.PrevNext = CHK_PREV_NEXT.Checked                                     '前後の行を検索対象に追加
+        stsMnt.NewLine = CBO_NEWLINE.SelectedIndex                                  '改行コードモード
+        stsMnt.CellWordWrap = CHK_WORDWRAP.Checked                                  'セルテキストの折り返し
         stsMnt = Nothing
     End Sub
     '''<summary>フォームロードイベント処理</summary>
