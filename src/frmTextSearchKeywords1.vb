@@ -217,13 +217,11 @@ Public Class frmTextSearchKeywords1
                 '---------------------------------------------------------------
                 '   タイトル
                 '---------------------------------------------------------------
-                Dim enu As System.Collections.Specialized.StringEnumerator = .Title.GetEnumerator()
-                Dim s As String
-                While enu.MoveNext()                                                        'タイトル数ループで検索
-                    s = enu.Current                                                         '
+                Dim enuTitle As System.Collections.Specialized.StringEnumerator = .Title.GetEnumerator()
+                While enuTitle.MoveNext()                                                   'タイトル数ループで検索
                     intIndex += 1                                                           'インデックス+1
                     ReDim Preserve g_tblSystem(intIndex)                                    '検索対象システムテーブル
-                    g_tblSystem(intIndex).Title = s                                         'Titleセット
+                    g_tblSystem(intIndex).Title = enuTitle.Current                          'Titleセット
                 End While
                 ' The three StringCollections are parallel: item i of Title, RootPath and
                 ' Extentions belong to the same entry. Title alone sizes the table, so RootPath
@@ -233,22 +231,18 @@ Public Class frmTextSearchKeywords1
                 '---------------------------------------------------------------
                 '   ルートパス
                 '---------------------------------------------------------------
-                Dim enu2 As System.Collections.Specialized.StringEnumerator = .RootPath.GetEnumerator()
-                Dim s2 As String
-                While enu2.MoveNext()                                                       'ルートパス数ループで検索
-                    s2 = enu2.Current                                                       '
-                    g_tblSystem(intIndex).RootPath = s2                                     'RootPathセット
+                Dim enuRootPath As System.Collections.Specialized.StringEnumerator = .RootPath.GetEnumerator()
+                While enuRootPath.MoveNext()                                                'ルートパス数ループで検索
+                    g_tblSystem(intIndex).RootPath = enuRootPath.Current                    'RootPathセット
                     intIndex += 1
                 End While
                 intIndex = 0
                 '---------------------------------------------------------------
                 '   拡張子リスト
                 '---------------------------------------------------------------
-                Dim enu3 As System.Collections.Specialized.StringEnumerator = .Extentions.GetEnumerator()
-                Dim s3 As String
-                While enu3.MoveNext()                                                       '拡張子リスト数ループで検索
-                    s3 = enu3.Current                                                       '
-                    g_tblSystem(intIndex).Extentions = s3                                   'Extentionsセット
+                Dim enuExtentions As System.Collections.Specialized.StringEnumerator = .Extentions.GetEnumerator()
+                While enuExtentions.MoveNext()                                              '拡張子リスト数ループで検索
+                    g_tblSystem(intIndex).Extentions = enuExtentions.Current                'Extentionsセット
                     intIndex += 1
                 End While
                 intIndex = 0
@@ -610,7 +604,7 @@ Public Class frmTextSearchKeywords1
         End While
         ' Replacing the table sets g_swUpdate, so the deletion is written to settings when the
         ' form closes.
-        g_tblSystem = CType(tblWork.Clone(), g_typSystem())                 '削除後テーブルをシステムタイトルテーブルにコピー
+        g_tblSystem = tblWork                                               '削除後テーブルをシステムタイトルテーブルにする
         g_swUpdate = True                                                   '検索対象システム情報を更新
         Call GP_ShowCombo()                                                 '検索対象システムコンボボックス
         Call GP_ClearForm()                                                 'Formをクリア
@@ -619,7 +613,7 @@ Public Class frmTextSearchKeywords1
     '''<summary>[MNU_GUIDE]クリックイベント処理</summary>
     ''' <remarks></remarks>
     Private Sub MNU_GUIDE_Click(sender As Object, e As EventArgs) Handles MNU_GUIDE.Click
-        Dim strDeskTopFolder As String      'exeフォルダー名
+        Dim strAppFolder As String          'exeフォルダー名
 
         '---------------------------------------------------------------
         '   二重クリック対応の場合
@@ -631,11 +625,11 @@ Public Class frmTextSearchKeywords1
         Else
             Exit Sub                                                            '二重クリック対応不可なら処理終了
         End If
-        strDeskTopFolder = FP_GET_AppPath()                                     'exeフォルダー取得
+        strAppFolder = FP_GET_AppPath()                                         'exeフォルダー取得
         Try
             ' Opens the guide text file that sits next to the executable with its associated
             ' program. A missing file raises an error, which is shown in a message box.
-            System.Diagnostics.Process.Start(IO.Path.Combine(strDeskTopFolder, "テキストキーワード使用一覧.txt"))
+            System.Diagnostics.Process.Start(IO.Path.Combine(strAppFolder, "テキストキーワード使用一覧.txt"))
         Catch ex As Exception
             MessageBox2.DialogShow(Me, ex.Message, "テキストキーワード使用一覧", MessageBoxButtons.OK,
                                     MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -694,7 +688,7 @@ Public Class frmTextSearchKeywords1
             Application.DoEvents()                              '残ったイベント処理の消化
             Using frmTextSearchKeywords1Bt As New dlgTextSearchKeywords1Bt()
                 With frmTextSearchKeywords1Bt                       'dlgTextSearchKeywords1Btオブジェクト
-                    .prpSystemTitle = CBO_SYSTEM_TITLE.Text.ToString().Trim()   'システムタイトル
+                    .prpSystemTitle = CBO_SYSTEM_TITLE.Text.Trim()   'システムタイトル
                     .prpRootPath = CCN_PATHNAME.PathName                        'ルートパス名
                     .prpKeyword = tblKeyword                            'キーワードテーブル
                     .prpDispKeyword = strDispKeyword                    '表示用キーワード
@@ -771,7 +765,7 @@ Public Class frmTextSearchKeywords1
         '-----------------------------------------------------------------------
         '   タイトル
         '-----------------------------------------------------------------------
-        If CBO_SYSTEM_TITLE.Text.ToString().Trim().Length = 0 Then
+        If CBO_SYSTEM_TITLE.Text.Trim().Length = 0 Then
             strMSG2 = "「タイトル」が入力されていません。"
             Call GP_AppendMessage(strMSG, strMSG2)
         End If
@@ -802,7 +796,7 @@ Public Class frmTextSearchKeywords1
                 ' placeholder, into "". Such cells are then skipped with other blank cells.
                 ' Keywords are not trimmed, so leading and trailing spaces stay part of the
                 ' keyword.
-                strWork = (String.Empty & .Rows(i).Cells(0).Value).ToString() 'キーワード(ワーク)
+                strWork = String.Empty & .Rows(i).Cells(0).Value             'キーワード(ワーク)
                 If strWork.Length > 0 Then                          '１文字以上のキーワードが見つかった場合
                     intMaxIndex += 1                                '配列の大きさ+1
                     ReDim Preserve tblKeyword(intMaxIndex)          'キーワードテーブル
@@ -875,7 +869,7 @@ Public Class frmTextSearchKeywords1
     Private Sub GP_CheckExtentions(ByRef strMSG As String,
                                     ByRef tblExtention() As String)
         Dim strWork As String                       '拡張子入力ワーク
-        strWork = TXT_EXT.Text.ToString().Trim()
+        strWork = TXT_EXT.Text.Trim()
         ' For a blank field, tblExtention is left as the caller passed it. GP_OK_Click passes an
         ' empty array, meaning no extension filter.
         If strWork.Length = 0 Then Exit Sub         'len() = 0 ならそのまま帰る
@@ -995,9 +989,9 @@ Public Class frmTextSearchKeywords1
         Dim strExt As String                            '拡張子
         Dim intIndex As Integer                         'インデックス
         Dim intFoundIndex As Integer                    '検出インデックス
-        strTITLE = CBO_SYSTEM_TITLE.Text.ToString().Trim()  'タイトル
+        strTITLE = CBO_SYSTEM_TITLE.Text.Trim()  'タイトル
         strRootPath = CCN_PATHNAME.PathName             'ルートフォルダ名
-        strExt = TXT_EXT.Text.ToString().Trim()         '拡張子
+        strExt = TXT_EXT.Text.Trim()         '拡張子
         intIndex = 0
         intFoundIndex = -1
         '-----------------------------------------------------------------------
