@@ -661,8 +661,6 @@ Friend Class dlgTextSearchKeywords1Bt
                               ByRef tblRec() As String, _
                               ByRef tblFindKeyword() As g_typFindKeyword)
 
-        Dim intProg As Integer = intIx + 1
-
         'レコード取り込み
         Dim strRec As String = tblRec(intIx).Trim()
         Dim strRecU As String = strRec.ToUpper()
@@ -933,7 +931,7 @@ Friend Class dlgTextSearchKeywords1Bt
 
         'セル記述形式行列変更
         Dim lngRef As Integer = objExcel.ReferenceStyle '←現在設定を逃がしておく
-        objExcel.ReferenceStyle = -4150                 'A1形式
+        objExcel.ReferenceStyle = -4150                 'R1C1形式(条件付き書式の数式)
 
         'シート 
         GP_SetUpSheet1(objExcel, objSH1)
@@ -993,7 +991,7 @@ Friend Class dlgTextSearchKeywords1Bt
                 End If
                 .NumberFormatLocal = "@"
                 .HorizontalAlignment = -4131    '列の配置 左詰め
-                .VerticalAlignment = -4160      '列の配置 上詰め
+                .VerticalAlignment = xlTop      '列の配置 上詰め
             End With
             'ファイル名
             With .Columns("$B")
@@ -1004,7 +1002,7 @@ Friend Class dlgTextSearchKeywords1Bt
                 End If
                 .NumberFormatLocal = "@"
                 .HorizontalAlignment = -4131    '列の配置 左詰め
-                .VerticalAlignment = -4160      '列の配置 上詰め
+                .VerticalAlignment = xlTop      '列の配置 上詰め
             End With
             '行数
             With .Columns("$C")
@@ -1015,7 +1013,7 @@ Friend Class dlgTextSearchKeywords1Bt
                 End If
                 .NumberFormatLocal = "#,##0;[赤]-#,##0"
                 .HorizontalAlignment = -4152    '列の配置 右詰め
-                .VerticalAlignment = -4160      '列の配置 上詰め
+                .VerticalAlignment = xlTop      '列の配置 上詰め
             End With
             '行内容
             With .Columns("$D")
@@ -1026,7 +1024,7 @@ Friend Class dlgTextSearchKeywords1Bt
                 End If
                 .NumberFormatLocal = "G/標準"   '標準
                 .HorizontalAlignment = -4131    '列の配置 左詰め
-                .VerticalAlignment = -4160      '列の配置 上詰め
+                .VerticalAlignment = xlTop      '列の配置 上詰め
                 ' Column D always wraps in prev/next mode so the joined lines show one under
                 ' another.
                 If g_blnPrevNext Then

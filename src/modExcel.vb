@@ -2,7 +2,7 @@ Friend Module modExcel
     '***************************************************************
     '   Excel定数
     '***************************************************************
-    Friend Const xlTop As Integer = -4160                               '上罫線(条件付き書式)
+    Friend Const xlTop As Integer = -4160                               '上(上罫線、上詰め)
     Friend Const xlPortrait As Integer = 1                              '縦
     Friend Const xlLandscape As Integer = 2                             '横
 
