@@ -560,8 +560,7 @@ Friend Class dlgTextSearchKeywords1Bt
 
         ' The progress value is 1-based so the last file reaches Maximum, which equals the file
         ' count.
-        Dim intProg As Integer = intTblIx + 1
-        GP_SetProgressBarValue(PRB_SYORITYU, intProg)
+        GP_SetProgressBarValue(PRB_SYORITYU, intTblIx + 1)
 
         Dim strFullName As String = tblFindCount(intTblIx).FullName
         ' Holds the file being read so the error message in GP_BatchMainProc names it.
