@@ -688,7 +688,7 @@ Public Class frmTextSearchKeywords1
             Application.DoEvents()                              '残ったイベント処理の消化
             Using frmTextSearchKeywords1Bt As New dlgTextSearchKeywords1Bt()
                 With frmTextSearchKeywords1Bt                       'dlgTextSearchKeywords1Btオブジェクト
-                    .prpSystemTitle = CBO_SYSTEM_TITLE.Text.Trim()   'システムタイトル
+                    .prpSystemTitle = CBO_SYSTEM_TITLE.Text.Trim()              'システムタイトル
                     .prpRootPath = CCN_PATHNAME.PathName                        'ルートパス名
                     .prpKeyword = tblKeyword                            'キーワードテーブル
                     .prpDispKeyword = strDispKeyword                    '表示用キーワード
@@ -989,9 +989,9 @@ Public Class frmTextSearchKeywords1
         Dim strExt As String                            '拡張子
         Dim intIndex As Integer                         'インデックス
         Dim intFoundIndex As Integer                    '検出インデックス
-        strTITLE = CBO_SYSTEM_TITLE.Text.Trim()  'タイトル
+        strTITLE = CBO_SYSTEM_TITLE.Text.Trim()         'タイトル
         strRootPath = CCN_PATHNAME.PathName             'ルートフォルダ名
-        strExt = TXT_EXT.Text.Trim()         '拡張子
+        strExt = TXT_EXT.Text.Trim()                    '拡張子
         intIndex = 0
         intFoundIndex = -1
         '-----------------------------------------------------------------------

@@ -109,7 +109,6 @@ Friend Module modExcel
                 objExcel.Visible = True                                 'Excelを表示
             End If
         Finally
-            g_swExcelDuringProc = False                                 'Excel出力終了
             GP_ReleaseExcelObject(objWBK)
             GP_ReleaseExcelObject(objExcel)
         End Try

@@ -21,16 +21,16 @@ Public Class Application
     Public SheetsInNewWorkbook As Integer = 3
     Public ActiveWindow As New Window
     Public ReadOnly Workbooks As New Workbooks(Me)
-    Private m_blnVisible As Boolean = False
+    Private g_blnVisible As Boolean = False
 
     '''<summary>表示(True にするとシートの内容を書き出す)</summary>
     Public Property Visible As Boolean
         Get
-            Return m_blnVisible
+            Return g_blnVisible
         End Get
         Set(ByVal value As Boolean)
-            m_blnVisible = value
-            If value Then Workbooks.WriteSheets()
+            g_blnVisible = value
+            If value Then Workbooks.GP_WriteSheets()
         End Set
     End Property
 
@@ -49,24 +49,24 @@ End Class
 
 Public Class Workbooks
     Friend ReadOnly Items As New List(Of Workbook)
-    Private ReadOnly m_objApp As Application
+    Private ReadOnly g_objApp As Application
 
     Friend Sub New(ByVal objApp As Application)
-        m_objApp = objApp
+        g_objApp = objApp
     End Sub
 
     Public Function Add() As Workbook
-        Dim objWBK As New Workbook(m_objApp.SheetsInNewWorkbook)
+        Dim objWBK As New Workbook(g_objApp.SheetsInNewWorkbook)
         Items.Add(objWBK)
         Return objWBK
     End Function
 
-    Friend Sub WriteSheets()
+    Friend Sub GP_WriteSheets()
         Dim strDir As String = Environment.GetEnvironmentVariable("EXCEL_STUB_DIR")
         If String.IsNullOrEmpty(strDir) Then strDir = Environment.CurrentDirectory
         For Each objWBK As Workbook In Items
             For Each objSheet As Worksheet In objWBK.Worksheets.Items
-                IO.File.WriteAllText(IO.Path.Combine(strDir, objSheet.Name & ".tsv"), objSheet.ToText(), Text.Encoding.UTF8)
+                IO.File.WriteAllText(IO.Path.Combine(strDir, objSheet.Name & ".tsv"), objSheet.FP_ToText(), Text.Encoding.UTF8)
             Next
         Next
     End Sub
@@ -84,7 +84,7 @@ End Class
 
 Public Class Worksheets
     Friend ReadOnly Items As New List(Of Worksheet)
-    Private m_intNext As Integer = 0
+    Private g_intNext As Integer = 0
 
     Public ReadOnly Property Count As Integer
         Get
@@ -100,8 +100,8 @@ Public Class Worksheets
 
     '''<summary>シートを追加(After 指定時はその後ろ、無ければ末尾)</summary>
     Public Function Add(Optional ByVal After As Object = Nothing) As Worksheet
-        m_intNext += 1
-        Dim objSheet As New Worksheet(Me, "Sheet" & m_intNext)
+        g_intNext += 1
+        Dim objSheet As New Worksheet(Me, "Sheet" & g_intNext)
         Items.Insert(If(After Is Nothing, Items.Count, Items.IndexOf(CType(After, Worksheet)) + 1), objSheet)
         Return objSheet
     End Function
@@ -115,35 +115,35 @@ Public Class Worksheet
     Public Active As Boolean = False
     Friend ReadOnly MaxRows As Integer = 1048576
     Friend ReadOnly Values As New Dictionary(Of Long, Object)
-    Private ReadOnly m_objParent As Worksheets
-    Private ReadOnly m_dicRanges As New Dictionary(Of String, Range)
+    Private ReadOnly g_objParent As Worksheets
+    Private ReadOnly g_dicRanges As New Dictionary(Of String, Range)
 
     Friend Sub New(ByVal objParent As Worksheets, ByVal strName As String)
-        m_objParent = objParent
+        g_objParent = objParent
         Name = strName
         Dim strRows As String = Environment.GetEnvironmentVariable("EXCEL_STUB_ROWS")
         If Not String.IsNullOrEmpty(strRows) Then MaxRows = CInt(strRows)
     End Sub
 
     Public Sub Activate()
-        For Each objSheet As Worksheet In m_objParent.Items
+        For Each objSheet As Worksheet In g_objParent.Items
             objSheet.Active = (objSheet Is Me)
         Next
     End Sub
 
     Public Sub Delete()
-        m_objParent.Items.Remove(Me)
+        g_objParent.Items.Remove(Me)
     End Sub
 
     Public ReadOnly Property Rows As Range
         Get
-            Return GetRange(1, 1, MaxRows, 16384)
+            Return FP_GetRange(1, 1, MaxRows, 16384)
         End Get
     End Property
 
     Public ReadOnly Property Cells As Range
         Get
-            Return GetRange(1, 1, MaxRows, 16384)
+            Return FP_GetRange(1, 1, MaxRows, 16384)
         End Get
     End Property
 
@@ -157,17 +157,17 @@ Public Class Worksheet
         If Cell2 IsNot Nothing Then
             Dim objFrom As Range = CType(Cell1, Range)
             Dim objTo As Range = CType(Cell2, Range)
-            Return GetRange(objFrom.Row1, objFrom.Col1, objTo.Row2, objTo.Col2)
+            Return FP_GetRange(objFrom.Row1, objFrom.Col1, objTo.Row2, objTo.Col2)
         End If
         Dim tblPart() As String = CStr(Cell1).Replace("$", "").Split(":"c)
         Dim intRow1, intCol1, intRow2, intCol2 As Integer
-        ParseCell(tblPart(0), intRow1, intCol1, 1)
-        ParseCell(tblPart(tblPart.Length - 1), intRow2, intCol2, MaxRows)
-        Return GetRange(intRow1, intCol1, intRow2, intCol2)
+        GP_ParseCell(tblPart(0), intRow1, intCol1, 1)
+        GP_ParseCell(tblPart(tblPart.Length - 1), intRow2, intCol2, MaxRows)
+        Return FP_GetRange(intRow1, intCol1, intRow2, intCol2)
     End Function
 
     '''<summary>"B12" を行と列に分ける(行が無ければ intNoRow)</summary>
-    Private Shared Sub ParseCell(ByVal strCell As String, ByRef intRow As Integer, ByRef intCol As Integer, ByVal intNoRow As Integer)
+    Private Shared Sub GP_ParseCell(ByVal strCell As String, ByRef intRow As Integer, ByRef intCol As Integer, ByVal intNoRow As Integer)
         intCol = 0
         Dim i As Integer = 0
         While i < strCell.Length AndAlso Char.IsLetter(strCell(i))
@@ -178,20 +178,20 @@ Public Class Worksheet
     End Sub
 
     '''<summary>同じ範囲には同じオブジェクトを返す(書式を保持するため)</summary>
-    Friend Function GetRange(ByVal intRow1 As Integer, ByVal intCol1 As Integer, ByVal intRow2 As Integer, ByVal intCol2 As Integer) As Range
+    Friend Function FP_GetRange(ByVal intRow1 As Integer, ByVal intCol1 As Integer, ByVal intRow2 As Integer, ByVal intCol2 As Integer) As Range
         Dim strKey As String = intRow1 & "," & intCol1 & "," & intRow2 & "," & intCol2
-        If Not m_dicRanges.ContainsKey(strKey) Then
-            m_dicRanges(strKey) = New Range(Me, intRow1, intCol1, intRow2, intCol2)
+        If Not g_dicRanges.ContainsKey(strKey) Then
+            g_dicRanges(strKey) = New Range(Me, intRow1, intCol1, intRow2, intCol2)
         End If
-        Return m_dicRanges(strKey)
+        Return g_dicRanges(strKey)
     End Function
 
-    Friend Shared Function Key(ByVal intRow As Integer, ByVal intCol As Integer) As Long
+    Friend Shared Function FP_Key(ByVal intRow As Integer, ByVal intCol As Integer) As Long
         Return CLng(intRow) * 100000L + intCol
     End Function
 
     '''<summary>セルの値をタブ区切りテキストにする</summary>
-    Friend Function ToText() As String
+    Friend Function FP_ToText() As String
         Dim intMaxRow, intMaxCol As Integer
         For Each lngKey As Long In Values.Keys
             intMaxRow = Math.Max(intMaxRow, CInt(lngKey \ 100000L))
@@ -201,7 +201,7 @@ Public Class Worksheet
         For intRow As Integer = 1 To intMaxRow
             For intCol As Integer = 1 To intMaxCol
                 Dim objValue As Object = Nothing
-                Values.TryGetValue(Key(intRow, intCol), objValue)
+                Values.TryGetValue(FP_Key(intRow, intCol), objValue)
                 Dim strValue As String = If(objValue Is Nothing, "", objValue.ToString())
                 If strValue.IndexOfAny({ControlChars.Tab, ControlChars.Cr, ControlChars.Lf, """"c}) >= 0 Then
                     strValue = """" & strValue.Replace("""", """""") & """"
@@ -222,7 +222,7 @@ Public Class Range
     Public ReadOnly Font As New Font
     Public ReadOnly Interior As New Interior
     Public ReadOnly FormatConditions As New FormatConditions
-    Private ReadOnly m_dicBorders As New Dictionary(Of Integer, Border)
+    Private ReadOnly g_dicBorders As New Dictionary(Of Integer, Border)
 
     Friend Sub New(ByVal objSheet As Worksheet, ByVal intRow1 As Integer, ByVal intCol1 As Integer, ByVal intRow2 As Integer, ByVal intCol2 As Integer)
         Sheet = objSheet
@@ -232,7 +232,7 @@ Public Class Range
     '''<summary>範囲内のセル(Cells(行, 列))</summary>
     Default Public ReadOnly Property Item(ByVal RowIndex As Integer, ByVal ColumnIndex As Integer) As Range
         Get
-            Return Sheet.GetRange(Row1 + RowIndex - 1, Col1 + ColumnIndex - 1, Row1 + RowIndex - 1, Col1 + ColumnIndex - 1)
+            Return Sheet.FP_GetRange(Row1 + RowIndex - 1, Col1 + ColumnIndex - 1, Row1 + RowIndex - 1, Col1 + ColumnIndex - 1)
         End Get
     End Property
 
@@ -247,22 +247,22 @@ Public Class Range
     Public Property Value As Object
         Get
             Dim objValue As Object = Nothing
-            Sheet.Values.TryGetValue(Worksheet.Key(Row1, Col1), objValue)
+            Sheet.Values.TryGetValue(Worksheet.FP_Key(Row1, Col1), objValue)
             Return objValue
         End Get
         Set(ByVal value As Object)
             Dim tblValue As Array = TryCast(value, Array)
             For intRow As Integer = Row1 To Row2
                 For intCol As Integer = Col1 To Col2
-                    Sheet.Values(Worksheet.Key(intRow, intCol)) = If(tblValue Is Nothing, value, tblValue.GetValue(intRow - Row1, intCol - Col1))
+                    Sheet.Values(Worksheet.FP_Key(intRow, intCol)) = If(tblValue Is Nothing, value, tblValue.GetValue(intRow - Row1, intCol - Col1))
                 Next
             Next
         End Set
     End Property
 
     Public Function Borders(ByVal Index As Integer) As Border
-        If Not m_dicBorders.ContainsKey(Index) Then m_dicBorders(Index) = New Border
-        Return m_dicBorders(Index)
+        If Not g_dicBorders.ContainsKey(Index) Then g_dicBorders(Index) = New Border
+        Return g_dicBorders(Index)
     End Function
 
     Public Sub AutoFilter()
@@ -291,33 +291,33 @@ Public Class Border
 End Class
 
 Public Class FormatConditions
-    Private ReadOnly m_lstItems As New List(Of FormatCondition)
+    Private ReadOnly g_lstItems As New List(Of FormatCondition)
 
     Default Public ReadOnly Property Item(ByVal Index As Integer) As FormatCondition
         Get
-            Return m_lstItems(Index - 1)
+            Return g_lstItems(Index - 1)
         End Get
     End Property
 
     Public Function Add(ByVal Type As Integer, Optional ByVal Formula1 As String = "") As FormatCondition
         Dim objCondition As New FormatCondition With {.Type = Type, .Formula1 = Formula1}
-        m_lstItems.Add(objCondition)
+        g_lstItems.Add(objCondition)
         Return objCondition
     End Function
 
     Public Sub Delete()
-        m_lstItems.Clear()
+        g_lstItems.Clear()
     End Sub
 End Class
 
 Public Class FormatCondition
     Public Type As Integer
     Public Formula1 As String
-    Private ReadOnly m_objBorders As New Dictionary(Of Integer, Border)
+    Private ReadOnly g_objBorders As New Dictionary(Of Integer, Border)
 
     Public Function Borders(ByVal Index As Integer) As Border
-        If Not m_objBorders.ContainsKey(Index) Then m_objBorders(Index) = New Border
-        Return m_objBorders(Index)
+        If Not g_objBorders.ContainsKey(Index) Then g_objBorders(Index) = New Border
+        Return g_objBorders(Index)
     End Function
 End Class
 
