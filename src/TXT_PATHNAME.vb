@@ -76,7 +76,7 @@ Public Class TXT_PATHNAME
         Try
             AppActivate(WindowName)                                     'ウィンドウをアクティブにする
         Catch ex As Exception
-
+            '指定のウィンドウが無ければアクティブにしない
         End Try
     End Sub
 End Class

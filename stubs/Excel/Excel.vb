@@ -9,7 +9,6 @@
 '   フォルダ(未指定ならカレントフォルダ)に書き出す。
 '   シートの行数は 1,048,576(環境変数 EXCEL_STUB_ROWS で変更可)。
 '***************************************************************
-Imports System.Collections.Generic
 
 '''<summary>Excel.Application の代用品</summary>
 <System.Runtime.InteropServices.ProgId("Excel.Application")>
@@ -313,11 +312,11 @@ End Class
 Public Class FormatCondition
     Public Type As Integer
     Public Formula1 As String
-    Private ReadOnly g_objBorders As New Dictionary(Of Integer, Border)
+    Private ReadOnly g_dicBorders As New Dictionary(Of Integer, Border)
 
     Public Function Borders(ByVal Index As Integer) As Border
-        If Not g_objBorders.ContainsKey(Index) Then g_objBorders(Index) = New Border
-        Return g_objBorders(Index)
+        If Not g_dicBorders.ContainsKey(Index) Then g_dicBorders(Index) = New Border
+        Return g_dicBorders(Index)
     End Function
 End Class
 
