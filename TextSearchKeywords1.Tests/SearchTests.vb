@@ -84,6 +84,10 @@ Public Class SearchTests
                                                                                             chkCase.Checked = False
                                                                                             chkRegex.Checked = True
                                                                                         End Sub)))
+                  Assert.Equal({"f.txt|1|Hello World", "f.txt|2|hello world"}, HitRows(RunSearch(frmMain, strRoot, {"^hello\s"}, Sub()
+                                                                                                                                 chkCase.Checked = False
+                                                                                                                                 chkRegex.Checked = True
+                                                                                                                             End Sub)))
                   Assert.Equal({"f.txt|1|Hello World"}, HitRows(RunSearch(frmMain, strRoot, {"^H[a-z]+ W"}, Sub()
                                                                                                                 chkCase.Checked = True
                                                                                                                 chkRegex.Checked = True

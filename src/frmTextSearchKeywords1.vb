@@ -802,12 +802,12 @@ Public Class frmTextSearchKeywords1
                     ReDim Preserve tblKeyword(intMaxIndex)          'キーワードテーブル
                     ReDim Preserve tblDispKeyword(intMaxIndex)      '表示用キーワードテーブル
                     tblDispKeyword(intMaxIndex) = strWork           '表示用キーワードテーブルにキーワードをセット
-                    If CHK_CASE.Checked = False Then
-                        ' Only the search table is upper-cased. The display table keeps the text
-                        ' as typed.
+                    If CHK_CASE.Checked = False AndAlso CHK_REGEX.Checked = False Then
+                        ' Only the search table is upper-cased, and only for the plain search. The
+                        ' display table keeps the text as typed.
                         tblKeyword(intMaxIndex) = strWork.ToUpper() 'キーワード(大文字、小文字の区別なし)
                     Else
-                        tblKeyword(intMaxIndex) = strWork           'キーワード(大文字、小文字の区別あり)
+                        tblKeyword(intMaxIndex) = strWork           'キーワード(大文字、小文字の区別あり、または正規表現)
                     End If
                 End If
                 i += 1                                              'インデックス+1
